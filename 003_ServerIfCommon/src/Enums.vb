@@ -32,6 +32,14 @@ Public Class Enums
         ''' 期限付きライセンス
         ''' </summary>
         Limited
+        ''' <summary>
+        ''' 試用ライセンス
+        ''' </summary>
+        Trial
+        ''' <summary>
+        ''' 次期バージョン用ライセンス
+        ''' </summary>
+        License_Next
     End Enum
 
     ''' <summary>
