@@ -461,4 +461,29 @@ LOGIN_NG:
         Return (rstr)
     End Function
 
+    ''' <summary>
+    ''' pStartDt から pWaitSec + pAddSec 秒経つまで待機する（待機中は待機ダイアログに残り秒数を表示）
+    ''' </summary>
+    Public Sub LastWait(pStartDt As DateTime, pWaitSec As Integer, pAddSec As Integer)
+        Dim endDt As DateTime = pStartDt.AddSeconds(pWaitSec + pAddSec)
+        If endDt <= Now Then Return
+        ShowWaitDialog()
+        Do While Now < endDt
+            If TextObj IsNot Nothing Then TextObj.Text = CStr(Math.Ceiling((endDt - Now).TotalSeconds))
+            Application.DoEvents()
+            System.Threading.Thread.Sleep(100)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' ユーザーエージェントファイルの1行目を読む（ファイルがなければ pUserAgent はそのまま）
+    ''' </summary>
+    Public Shared Sub ReadUserAgentFile(pFilePath As String, ByRef pUserAgent As String)
+        If File.Exists(pFilePath) Then
+            Using sr As New StreamReader(pFilePath)
+                pUserAgent = If(sr.ReadLine(), "").Trim()
+            End Using
+        End If
+    End Sub
+
 End Class

@@ -12,4 +12,11 @@ Partial Public Class Hash
 
     End Function
 
+    ''' <summary>
+    ''' バイト配列を16進文字列（小文字・区切りなし）へ変換する
+    ''' </summary>
+    Public Shared Function ByteToHex(pBytes As Byte()) As String
+        Return BitConverter.ToString(pBytes).Replace("-", "").ToLower()
+    End Function
+
 End Class

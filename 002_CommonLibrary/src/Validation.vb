@@ -262,4 +262,14 @@ Partial Public NotInheritable Class Validation
         End If
     End Function
 
+    Private Shared Function IsDateString(ByVal pDateStr As String) As Boolean
+        Dim dt As DateTime
+        Return DateTime.TryParse(pDateStr, dt)
+    End Function
+
+    Private Shared Function IsDateValue(ByVal iYear As Integer, ByVal iMonth As Integer, ByVal iDay As Integer) As Boolean
+        If iYear < 1 OrElse iYear > 9999 OrElse iMonth < 1 OrElse iMonth > 12 OrElse iDay < 1 Then Return False
+        Return iDay <= DateTime.DaysInMonth(iYear, iMonth)
+    End Function
+
 End Class
