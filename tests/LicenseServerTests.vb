@@ -2,7 +2,7 @@ Imports CommonLibrary
 Imports LicenseServer
 
 ''' <summary>
-''' Starts the licence server stand-in on a free port of this machine for the tests that need it.
+''' Starts the licence server stand-in at the address of the tests' settings (app.config) for the tests that need it.
 ''' </summary>
 Public Class StandIn
     Implements IDisposable
@@ -11,12 +11,8 @@ Public Class StandIn
     Public ReadOnly Url As String
 
     Public Sub New()
-        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        probe.Start()
-        Dim port As Integer = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
-        probe.Stop()
-        Server = New StandInServer(port)
-        Url = Server.Prefix & "ServerIF.asmx"
+        Url = New DalvaDex.ServerIF().Url
+        Server = New StandInServer(New Uri(Url).Port)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -43,6 +43,44 @@ Partial Public Class EnvironmentTestForm
         End
     End Sub
 
+#Region "通信チェック"
+    ''' <summary>
+    ''' 接続確認先（_checkUrl、_checkUrl2 の順）へ ConnectionChk を送り、失敗時は _maxCount 回まで
+    ''' （プロキシの2組目があれば切り替えて）再試行する。結果をログと TxtCheckResult へ出す。
+    ''' </summary>
+    Private Sub ConnectTest()
+        Dim success As Boolean = False
+        Dim userAgent As String = GetUserAgentFromFile(CommonConst.FILENAME_USERAGENT)
+        If userAgent <> "" Then _serverIf.UserAgent = userAgent
+        _message = ""
+        For Each url As String In New String() {_checkUrl, _checkUrl2}
+            If url = "" Then Continue For
+            _serverIf.Url = url
+            _serverIf.Proxy = SetProxy()
+            _count = 0
+            Do While Not success AndAlso _count < _maxCount
+                _count += 1
+                Dim answer As String
+                Try
+                    answer = _serverIf.ConnectionChk()
+                    success = (answer = CommonConst.Status_Normal)
+                Catch ex As Exception
+                    answer = ex.Message
+                End Try
+                _message &= String.Format("{0:yyyy/MM/dd HH:mm:ss} {1} ({2}/{3}) {4}", Now, url, _count, _maxCount, answer) & vbCrLf
+                If Not success AndAlso _serverIf.Proxy IsNot Nothing AndAlso _proxyInfo.Address2 <> "" Then
+                    _serverIf.Proxy = SetProxy(True)
+                End If
+            Loop
+            If success Then Exit For
+        Next
+        _message &= If(success, "通信成功", "通信失敗") & vbCrLf
+        SetLogValue(_message)
+        TxtCheckResult.Text = _message
+        IsUploadResult = success
+    End Sub
+#End Region
+
 #Region "プロキシ設定・取得"
     Private Function SetProxy(Optional a As Boolean = False) As System.Net.WebProxy
         If a Then
