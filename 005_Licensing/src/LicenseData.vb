@@ -184,10 +184,15 @@ Friend Class LicenseData
 
         ' .NETのDateTimeに変換して返却
         ' --------------------------------------------------------
-        Friend ReadOnly Property [Date]() As DateTime
+        Friend Property [Date]() As DateTime
             Get
                 Return New DateTime(Me.Year, Me.Month, Me.Day)
             End Get
+            Set(ByVal Value As DateTime)
+                Me.Year = CType(Value.Year, UInt16)
+                Me.Month = CType(Value.Month, Byte)
+                Me.Day = CType(Value.Day, Byte)
+            End Set
         End Property
 
 
@@ -276,7 +281,7 @@ Friend Class LicenseData
             cls.Key = encKey
             Try
 
-                tmp_ary = cls.Decrypt(scnstring)
+                tmp_ary = cls.DecryptBytes(scnstring)
             Catch ex As Exception
                 Return False
 

@@ -35,6 +35,20 @@ Partial Class LicenseDialog
 		Return False
 	End Function
 
+	''' <summary>
+	''' 入力されたライセンスコードを復号し、含まれる利用者コードを照合する。正しければ EndCode 1 で閉じる。
+	''' </summary>
+	Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+		Dim license As New LicenseData(AppConstants.SettingsFileName, AppConstants.ExecutableFileName)
+		If Not license.TryDecode(LicenseCode_TextBox.Text.Trim()) Then
+			MessageBox.Show(Messages.InvalidCodeMessage(), Messages.InvalidCodeCaption(), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+		ElseIf ValidateLicenseCode(license.TextEncodingName) Then
+			ManualLicenseCode = license
+			EndCode = 1
+			Hide()
+		End If
+	End Sub
+
 	Private Sub LicenseDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		' With the check disabled, the title and the option file are left untouched.
 		If Not AppSettings.LicenseCheckEnabled Then

@@ -81,6 +81,24 @@ Friend Class LicenseForm
 
     End Sub
 #End Region
+#Region "日付表示"
+    ''' <summary>保守残日数の表示書式</summary>
+    Private Const MaintenanceEndDateRestFormat As String = "残り{0}日"
+    ''' <summary>保守終了の表示</summary>
+    Private Const MaintenanceEndDateRestBeEnd As String = "保守終了"
+
+    ''' <summary>有効期限の変更時：残り日数を表示する（10日以下・期限切れは赤）</summary>
+    Private Sub ExpirationDateTextBox_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Dim endDate As Date
+        Me.TxtExpirationDateCnt.Text = ""
+        Me.TxtExpirationDateCnt.ForeColor = Color.Blue
+        If DateTime.TryParse(Me.ExpirationDateTextBox.Text, endDate) Then
+            Dim restDays As Long = DateDiff(DateInterval.Day, DateTime.Today, endDate)
+            Me.TxtExpirationDateCnt.Text = CStr(Math.Max(restDays, 0))
+            If 10 >= restDays Then Me.TxtExpirationDateCnt.ForeColor = Color.Red
+        End If
+    End Sub
+#End Region
 #Region "プライベート関数"
     ''' <summary>情報欄のテキスト変更されたときの処理</summary>
     ''' <param name="sender">呼び出し元オブジェクト</param>

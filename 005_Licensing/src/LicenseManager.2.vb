@@ -8,7 +8,7 @@ Partial Friend Class LicenseManager
     ''' from its own key and seeded from the root key when missing. Only ApplicationID is
     ''' tracked for saving, so the other setters change memory only.
     ''' </summary>
-    Friend Class ApplicationLicense
+    Partial Friend Class ApplicationLicense
         Private m_RegistryKey As String
         Private m_ApplicationID As UShort
         Private m_UserID As String = ""

@@ -71,7 +71,7 @@ Partial Friend Class LicenseRequestForm
         '申請コードの生成
         retstr = OptionFileLoader.ExportOptionsToBytes(Me.CheckedListBoxDataGridView)
 
-        cryptStr = AppSettings.Cls_Crypt.DecryptData(retstr)
+        cryptStr = AppSettings.LicenseClient.BuildLicenseRequestPacket(retstr)
         Me.LicenseRequestCodeTextBox.Text = cryptStr
 
         ' The warning and confirmation box appear only after a code exists.
@@ -128,4 +128,10 @@ Partial Friend Class LicenseRequestForm
             MyBase.WndProc(m)
         End If
     End Sub
+    ''' <summary>
+    ''' 画面タイトル
+    ''' </summary>
+    Private Shared Function GetUNS_Installer_Failure_Form_Text() As String
+        Return "ライセンス申請コード"
+    End Function
 End Class

@@ -1,5 +1,4 @@
 Imports Licensing
-Imports System.Windows.Forms
 
 Namespace Global.ClientDll
 <Global.Microsoft.VisualBasic.ComClass("d4cfdaec-48cc-4019-8b32-47dbc2524821", "c8fa93d5-b9bb-469a-b688-71a6bd1d3a24", "aa6382a0-b181-4cfd-8a92-4d34505e8191")> _
@@ -8,6 +7,13 @@ Public Class ClientDllIf
     Private _optionId As Long
     Friend _optionName As String
     Friend _optionType As Integer
+
+    ''' <summary>
+    ''' ホストが作成したとき、ライセンス処理の LicenseClient を用意する
+    ''' </summary>
+    Public Sub New()
+        AppSettings.LicenseClient = New LicenseClient()
+    End Sub
 
     Public WriteOnly Property ApplicationID() As Integer
         Set(ByVal Value As Integer)

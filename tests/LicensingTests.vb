@@ -1,0 +1,67 @@
+Imports Licensing
+
+Public Class LicensingTests
+
+    Private Shared Function NewData(ByVal userCode As String) As LicenseData
+        Dim data As New LicenseData(AppConstants.SettingsFileName, AppConstants.ExecutableFileName) With {
+            .ProductCode = 7, .Version = 2, .Revision = 1, .TextEncodingName = userCode, .ExtraData = New Byte() {1, 2, 3, 4, 5, 6},
+            .LicenseForm = Enums.LicenseFormEnum.Limited, .TransferMode = Enums.TransferEnum.Transfer, .UserCount = 5}
+        data.Expiry.Date = #3/31/2030#
+        data.Options.Add(New [Option](3, "", True))
+        Return data
+    End Function
+
+    <Fact>
+    Public Sub LicenseDataRoundTripsAndATamperedCodeIsRefused()
+        Dim code As String = NewData("ACEG").ToEncryptedString()
+        Dim back As New LicenseData(AppConstants.SettingsFileName, AppConstants.ExecutableFileName)
+        Assert.True(back.TryDecode(code))
+        Assert.Equal(#3/31/2030#, back.Expiry.Date)
+        Assert.Equal(7US, back.ProductCode)
+        Assert.Equal("ACEG", back.TextEncodingName)
+        Assert.Equal(Enums.LicenseFormEnum.Limited, back.LicenseForm)
+        Assert.Equal(Enums.TransferEnum.Transfer, back.TransferMode)
+        Assert.Equal(5, back.UserCount)
+        Assert.Equal(3, back.Options.Single().OptionID)
+        Dim tampered As String = code.Substring(0, code.Length - 4) & If(code(code.Length - 4) = "A"c, "B", "A") & code.Substring(code.Length - 3)
+        Assert.False(New LicenseData(AppConstants.SettingsFileName, AppConstants.ExecutableFileName).TryDecode(tampered))
+        Assert.False(New LicenseData("other", "key").TryDecode(code))
+    End Sub
+
+    <Fact>
+    Public Sub RequestCodeCarriesTheMachineIdAndTheHostsApplication()
+        Dim host As New ClientDll.ClientDllIf() With {.ApplicationID = 21, .ApplicationVersion = 3, .ApplicationRevision = 4}
+        AppSettings.UserId = "ABCDEFGH"
+        AppSettings.Password = "12345678"
+        Dim code As String
+        Using form As New LicenseRequestForm() With {.AppName = "App"}
+            form.Show()
+            CommonFormTests.Find(Of Button)(form, "CodeMakeButton").PerformClick()
+            code = CommonFormTests.Find(Of TextBox)(form, "LicenseRequestCodeTextBox").Text
+        End Using
+        Dim codec As New LicenseCodec(AppConstants.SettingsFileName, AppConstants.ExecutableFileName)
+        Assert.True(codec.TryDecode(code))
+        Assert.Equal(21US, codec.ApplicationId)
+        Assert.Equal(3S, codec.MajorVersion)
+        Assert.Equal(4S, codec.MinorVersion)
+        Assert.Equal("ACEG", codec.ProductCode)
+        Assert.Equal("12345678", codec.SerialNumber)
+        Assert.Equal(CommonLibrary.hardware.GetMacAddresses().Skip(4), codec.MacAddress2.Skip(4))
+    End Sub
+
+    <Fact>
+    Public Sub LicenseDialogRefusesWrongCodes()
+        AppSettings.SilentOption = True
+        AppSettings.UserId = "ABCDEFGH"
+        For Each code As String In {"WRONG", "", NewData("ZZZZ").ToEncryptedString()}
+            Using dialog As New LicenseDialog()
+                dialog.Show()
+                CommonFormTests.Find(Of TextBox)(dialog, "LicenseCode_TextBox").Text = code
+                CommonFormTests.Find(Of Button)(dialog, "OkButton").PerformClick()
+                Assert.NotEqual(1, dialog.EndCode)
+                Assert.Null(dialog.ManualLicenseCode)
+            End Using
+        Next
+    End Sub
+
+End Class
