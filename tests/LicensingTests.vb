@@ -65,3 +65,36 @@ Public Class LicensingTests
     End Sub
 
 End Class
+
+Public Class LicenseManagerTests
+
+    <Fact>
+    Public Sub ReturnedEntryAndItsOptionsAreSavedAndReadBack()
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(AppConstants.ConfigName, False)
+        Dim appKey As String = AppConstants.ConfigName & "\77"
+        Dim entry As New LicenseManager.ApplicationLicense.LicenseEntry(appKey, "2", AppConstants.SettingsFileName, AppConstants.ExecutableFileName) With {
+            .Version = 2, .Revision = 5, .UsingLicenseId = 123, .LicenseExpirationDate = #6/30/2031#, .ApplicationName = "App", .InstallationDir = "C:\App",
+            .LicenseForm = Enums.LicenseFormEnum.Limited, .TransmitFlag = Enums.TransferEnum.Transfer, .AvailableFlag = False}
+        entry.LicenseRegistrationDate = #1/2/2025#
+        entry.kd()
+
+        Dim manager As New LicenseManager(AppConstants.SettingsFileName, AppConstants.ExecutableFileName)
+        Dim loaded = manager.FindLicenseEntry(77, 2)
+        Assert.Equal(123, loaded.UsingLicenseId)
+        Assert.Equal(#6/30/2031#, loaded.LicenseExpirationDate)
+        Assert.Equal("C:\App", loaded.InstallationDir)
+        Assert.Equal(Enums.TransferEnum.Transfer, loaded.TransmitFlag)
+        Assert.Equal(0, manager.GetUserAppLicense(77, 2, Nothing))
+        Assert.Equal(0, manager.GetUserAppLicense(77, 3, Nothing))
+
+        manager.AddOptionLicense(77, 2, 4, "Option4")
+        manager.RefreshApplication(77, 2)
+        Assert.True(manager.FindLicenseEntry(77, 2).FindOption(4).Status)
+        manager.RemoveOptionLicense(77, 2, 4)
+        Dim reloaded As New LicenseManager(AppConstants.SettingsFileName, AppConstants.ExecutableFileName)
+        Dim opt = reloaded.FindLicenseEntry(77, 2).FindOption(4)
+        Assert.Equal("Option4", opt.OptionName)
+        Assert.False(opt.Status)
+    End Sub
+
+End Class

@@ -45,6 +45,7 @@ Partial Public NotInheritable Class Validation
             NameCount = FileNames.Length
         End If
 
+        Try
         For i As Integer = 0 To NameCount - 1
             Dim ProcessList As ManagementObjectCollection = New ManagementObjectSearcher("" & FileNames(i) & "").Get()
 
@@ -118,6 +119,11 @@ Partial Public NotInheritable Class Validation
                 ProcessClass.Dispose()
             Next
         End If
+
+        Catch ex As NotImplementedException
+            ' WMI (System.Management) is not implemented under Mono, so no process can be matched
+            ' there and none is counted.
+        End Try
 
         Return ProcessCount
     End Function

@@ -228,9 +228,11 @@ Partial Friend Class LicenseManager
 
                 ' LoadSettings runs first, so ApplicationID and the user details are set
                 ' before any entry is read.
+                ' The names are read first: under Mono, LoadSettings closing its own handle to this key
+                ' invalidates AppKey.
+                Dim subKeyNames() As String = AppKey.GetSubKeyNames()
                 LoadSettings()
 
-                Dim subKeyNames() As String = AppKey.GetSubKeyNames()
                 For Each subKeyName As String In subKeyNames
                     Dim LicKey As Microsoft.Win32.RegistryKey = OpenKey(m_RegistryKey & Messages.ov(), False, RegPlaceEnum.CurrentUser)
                     Try

@@ -801,12 +801,14 @@ Partial Friend Class LicenseManager
                 Exit Function
             End If
 
+            ' Read before the nested opens below: under Mono, closing another handle to the same key
+            ' invalidates this one.
+            Dim asubKeyNames() As String = UserKey.GetSubKeyNames()
             'ユーザー情報の読み込み
             LoadCredentials()
 
             ' The list is added to, not cleared, so calling this again adds every application
             ' a second time.
-            Dim asubKeyNames() As String = UserKey.GetSubKeyNames()
 
             'アプリケーション数分ループ
             For Each sub_key_name As String In asubKeyNames
