@@ -14,7 +14,7 @@ Module Program
         Dim ok As Boolean = Host.CallFunction(mode, s(0), s(1), s(2), s(3), s(4), s(5), s(6), s(7), s(8), s(9),
             b(0), b(1), b(2), b(3), b(4), b(5), b(6), b(7), b(8), b(9), d(0), d(1), d(2), d(3), d(4), d(5), d(6), d(7), d(8), d(9),
             n(0), n(1), n(2), n(3), n(4), n(5), n(6), n(7), n(8), n(9), x(0), x(1), x(2), x(3), x(4), x(5), x(6), x(7), x(8), x(9), msg)
-        Console.WriteLine("{0}: {1} (int0={2}, int1={3})", title, If(ok, "granted", "refused"), n(0), n(1))
+        Console.WriteLine("{0}: {1} (int0={2}, int1={3})", title, If(ok, "ok", "refused"), n(0), n(1))
     End Sub
 
     Sub Main(ByVal args As String())
