@@ -72,13 +72,13 @@ Public Class LicenseManagerTests
     Public Sub ReturnedEntryAndItsOptionsAreSavedAndReadBack()
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(AppConstants.ConfigName, False)
         Dim appKey As String = AppConstants.ConfigName & "\77"
-        Dim entry As New LicenseManager.ApplicationLicense.LicenseEntry(appKey, "2", AppConstants.SettingsFileName, AppConstants.ExecutableFileName) With {
+        Dim entry As New Licensing.LicenseManager.ApplicationLicense.LicenseEntry(appKey, "2", AppConstants.SettingsFileName, AppConstants.ExecutableFileName) With {
             .Version = 2, .Revision = 5, .UsingLicenseId = 123, .LicenseExpirationDate = #6/30/2031#, .ApplicationName = "App", .InstallationDir = "C:\App",
             .LicenseForm = Enums.LicenseFormEnum.Limited, .TransmitFlag = Enums.TransferEnum.Transfer, .AvailableFlag = False}
         entry.LicenseRegistrationDate = #1/2/2025#
         entry.kd()
 
-        Dim manager As New LicenseManager(AppConstants.SettingsFileName, AppConstants.ExecutableFileName)
+        Dim manager As New Licensing.LicenseManager(AppConstants.SettingsFileName, AppConstants.ExecutableFileName)
         Dim loaded = manager.FindLicenseEntry(77, 2)
         Assert.Equal(123, loaded.UsingLicenseId)
         Assert.Equal(#6/30/2031#, loaded.LicenseExpirationDate)
@@ -91,7 +91,7 @@ Public Class LicenseManagerTests
         manager.RefreshApplication(77, 2)
         Assert.True(manager.FindLicenseEntry(77, 2).FindOption(4).Status)
         manager.RemoveOptionLicense(77, 2, 4)
-        Dim reloaded As New LicenseManager(AppConstants.SettingsFileName, AppConstants.ExecutableFileName)
+        Dim reloaded As New Licensing.LicenseManager(AppConstants.SettingsFileName, AppConstants.ExecutableFileName)
         Dim opt = reloaded.FindLicenseEntry(77, 2).FindOption(4)
         Assert.Equal("Option4", opt.OptionName)
         Assert.False(opt.Status)

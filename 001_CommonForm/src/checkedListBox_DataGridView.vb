@@ -36,7 +36,8 @@ Public Class CheckedListBox_DataGridView
     End Sub
     Private Sub dgv_SelectionChanged(sender As Object, e As EventArgs)
         '行選択時に、最初のセルを編集不能とする。
-        CheckedListBoxDgv.CurrentCell = CheckedListBoxDgv.Item(1, CheckedListBoxDgv.CurrentCell.RowIndex)
+        ' Only when another cell is current: under Mono, setting the same cell raises the event again.
+        If CheckedListBoxDgv.CurrentCell.ColumnIndex <> 1 Then CheckedListBoxDgv.CurrentCell = CheckedListBoxDgv.Item(1, CheckedListBoxDgv.CurrentCell.RowIndex)
     End Sub
     Public Sub SetDataGridView()
         'DataGridView設定

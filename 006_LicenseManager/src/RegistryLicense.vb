@@ -245,7 +245,7 @@ Partial Friend Class RegistryLicense
     ''' One licence kept under its own path in the current user hive. Codes must be assigned
     ''' before Commit, which loops over it.
     ''' </summary>
-    Friend Class LicenseEntry
+    Partial Friend Class LicenseEntry
         Private _path As String
         Private _id As UShort
         Private _product As String
@@ -348,7 +348,7 @@ Partial Friend Class RegistryLicense
             Using key As Microsoft.Win32.RegistryKey = OpenKey(_path, False, RegistryHive.CurrentUser)
                 If key Is Nothing Then Return result
                 Dim pathParts As String() = _path.Split(New Char() {"\"c})
-                Dim cipher As LicenseCipher
+                Dim cipher As TripleDesCipher
                 Dim data As String
                 ' A numeric last path segment supplies the id, taking the part before any '.',
                 ' so a path ending "\7" gives 7. Assigning _id directly skips MarkChanged, so
@@ -357,7 +357,7 @@ Partial Friend Class RegistryLicense
                     Dim versionParts As String() = pathParts(pathParts.Length - 1).Split(New Char() {"."c})
                     _id = CUShort(versionParts(0))
                 End If
-                cipher = New LicenseCipher(LicenseCipher.CipherMode.Standard)
+                cipher = New TripleDesCipher(TripleDesCipher.CryptoConfigEnum.TripleDES)
                 cipher.Key = _cipherKey
                 cipher.Salt = _cipherSalt
                 Try
@@ -713,7 +713,7 @@ Partial Friend Class RegistryLicense
         ''' One option with an id, a name and a usable bit, stored encrypted under its registry
         ''' path.
         ''' </summary>
-        Friend Class LicenseOption
+        Partial Friend Class LicenseOption
             Private _registryPath As String
             Private _optionId As Byte
             Private _optionName As String
@@ -787,7 +787,7 @@ Partial Friend Class RegistryLicense
                 Dim result As Boolean
                 Using key As Microsoft.Win32.RegistryKey = OpenKey(_registryPath, False, RegistryHive.CurrentUser)
                     If key Is Nothing Then Return result
-                    Dim cipher As New LicenseCipher(LicenseCipher.CipherMode.Standard)
+                    Dim cipher As New TripleDesCipher(TripleDesCipher.CryptoConfigEnum.TripleDES)
                     cipher.Key = _cipherKey
                     cipher.Salt = _cipherSalt
                     Dim data As Byte()
@@ -819,7 +819,7 @@ Partial Friend Class RegistryLicense
                 If Not (_modifyFlag = 0 And _optionId = 0) Then
                     Dim data As Byte() = ToBytes()
                     ' Uses the same key and salt as TryLoad so both values can be read back.
-                    Dim cipher As New LicenseCipher(LicenseCipher.CipherMode.Standard) With {.Key = _cipherKey, .Salt = _cipherSalt}
+                    Dim cipher As New TripleDesCipher(TripleDesCipher.CryptoConfigEnum.TripleDES) With {.Key = _cipherKey, .Salt = _cipherSalt}
                     Dim dataText As String = cipher.EncryptBytes(data)
                     Dim nameText As String = cipher.EncryptText(OptionName)
                     Using key As Microsoft.Win32.RegistryKey = CreateKey(_registryPath, RegistryHive.CurrentUser)
