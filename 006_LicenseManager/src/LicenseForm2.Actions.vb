@@ -31,7 +31,7 @@ Partial Public Class LicenseForm2
             Dim userId As String = InputBox("ユーザーID", Me.Text)
             Dim password As String = InputBox("パスワード", Me.Text)
             If userId = "" OrElse password = "" Then Return False
-            LoginRequest = New BDLoginRequest(userId, password, "", hardware.GetMacAddresses(), 1)
+            LoginRequest = New BDLoginRequest(userId, password, "", hardware.GetMacAddresses(), CShort(My.Application.Info.Version.Major))
         End If
         LookupKeys.AllowedRegion = LoginRequest.UserID
         LookupKeys.UserLicCtl.bServerIf = _connection.ServerConnect(True)
