@@ -2,7 +2,7 @@ Imports CommonLibrary
 Imports LicenseServer
 
 ''' <summary>
-''' Starts the licence server stand-in at the address of the tests' settings (app.config) for the tests that need it.
+''' Starts the licence server stand-in at the address of the clients' settings (port 18080) for the tests that need it.
 ''' </summary>
 Public Class StandIn
     Implements IDisposable
