@@ -35,13 +35,13 @@ Public Class CommonLibraryTests
     End Sub
 
     <Fact>
-    Public Sub OptionBitsRoundTripOnlyUsableOptions()
+    Public Sub OptionBitsRoundTripEveryOptionGiven()
         Dim bits As New OptionBitArray(New List(Of [Option]) From {New [Option](0, "a", True), New [Option](3, "b", False), New [Option](9, "c", True)})
         Assert.Equal(2, bits.Length)
         Dim buffer As Byte() = New Byte() {7, 7, 0, 0}
         bits.BitAray.CopyTo(buffer, 2)
         Dim back = New OptionBitArray(buffer, 2, 2).GetOption()
-        Assert.Equal(New Byte() {0, 9}, back.Select(Function(o) o.OptionID).ToArray())
+        Assert.Equal(New Byte() {0, 3, 9}, back.Select(Function(o) o.OptionID).ToArray())
         Assert.True(back.All(Function(o) o.Usable))
         Assert.Equal(0, New OptionBitArray(New List(Of [Option])).Length)
     End Sub

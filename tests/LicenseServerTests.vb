@@ -55,6 +55,12 @@ Public Class LicenseServerTests
     End Sub
 
     <Fact>
+    Public Sub UnreadableRequestGetsAFaultAtOnce()
+        Dim service As New DalvaDex.ServerIF() With {.Url = _url, .Timeout = 5000}
+        Assert.ThrowsAny(Of Web.Services.Protocols.SoapException)(Function() service.ADLogin("not a request"))
+    End Sub
+
+    <Fact>
     Public Sub ConnectFailsWhenNothingListens()
         Dim client As New ClientServerConnect() With {.ServerUrl1 = "http://127.0.0.1:1/ServerIF.asmx", .ServerUrl2 = "", .ServerRetryinterval = 0}
         Assert.False(client.ServerConnect(False))

@@ -33,6 +33,7 @@ Public Class LicensingTests
         Dim host As New ClientDll.ClientDllIf() With {.ApplicationID = 21, .ApplicationVersion = 3, .ApplicationRevision = 4}
         AppSettings.UserId = "ABCDEFGH"
         AppSettings.Password = "12345678"
+        AppSettings.Options = New List(Of [Option]) From {New [Option](2) With {.OptionName = "Two"}, New [Option](6) With {.OptionName = "Six"}}
         Dim code As String
         Using form As New LicenseRequestForm() With {.AppName = "App"}
             form.Show()
@@ -46,6 +47,7 @@ Public Class LicensingTests
         Assert.Equal(4S, codec.MinorVersion)
         Assert.Equal("ACEG", codec.ProductCode)
         Assert.Equal("12345678", codec.SerialNumber)
+        Assert.Equal(New Byte() {2, 6}, codec.Options.Select(Function(o) o.OptionID).ToArray())
         Assert.Equal(CommonLibrary.hardware.GetMacAddresses().Skip(4), codec.MacAddress2.Skip(4))
     End Sub
 

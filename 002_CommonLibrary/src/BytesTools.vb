@@ -35,14 +35,12 @@ Public Class OptionBitArray
     Public BitAray As Byte() = New Byte() {}
 
     ''' <summary>
-    ''' 使用可のオプション一覧から作成する
+    ''' オプション一覧から作成する（一覧のすべてのオプションのビットを立てる）
     ''' </summary>
     Public Sub New(ByVal pOptions As List(Of [Option]))
         For Each opt As [Option] In pOptions
-            If opt.Usable Then
-                If BitAray.Length <= opt.OptionID \ 8 Then ReDim Preserve BitAray(opt.OptionID \ 8)
-                BitAray(opt.OptionID \ 8) = CByte(BitAray(opt.OptionID \ 8) Or (1 << (opt.OptionID Mod 8)))
-            End If
+            If BitAray.Length <= opt.OptionID \ 8 Then ReDim Preserve BitAray(opt.OptionID \ 8)
+            BitAray(opt.OptionID \ 8) = CByte(BitAray(opt.OptionID \ 8) Or (1 << (opt.OptionID Mod 8)))
         Next
     End Sub
 

@@ -47,7 +47,6 @@ Friend NotInheritable Class AppSettings
     Friend Shared UsingUserName As String = ""
     Friend Shared PasswordWarningFlag As String = "0"
     Friend Shared MacAddress As Byte()
-    Friend Shared PcUniqueCode As Byte()
 
     Friend Shared LicenseForm As Byte
     Friend Shared ExpirationDate As Date
@@ -58,9 +57,7 @@ Friend NotInheritable Class AppSettings
     Friend Shared SaveExecutablePath As Boolean
 
     Friend Shared OptionInfo As OptionInfoStructure() = New OptionInfoStructure(0) {}
-    Friend Shared OptionInfoList As New List(Of OptionInfoStructure)
     Friend Shared Options As New List(Of [Option])
-    Friend Shared Op_Prods As List(Of [Option])
     Friend Shared ResponseOptions As List(Of [Option])
     Friend Shared LoginOptions As New List(Of [Option])
     Friend Shared AvailableOptions As New List(Of [Option])
@@ -153,6 +150,33 @@ Friend NotInheritable Class AppSettings
     Friend Shared ReadOnly Property LicenseCodeSource As String
         Get
             Return UserId
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' MacAddress の別名（このPCの識別コード。LicenseClient.New が設定する）
+    ''' </summary>
+    Friend Shared ReadOnly Property PcUniqueCode As Byte()
+        Get
+            Return MacAddress
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Options の別名（OptionFileLoader が読み込んだオプション。ライセンス要求書の一覧）
+    ''' </summary>
+    Friend Shared ReadOnly Property Op_Prods As List(Of [Option])
+        Get
+            Return Options
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' OptionInfo の別名（ホストが登録したオプション。OptionInfo の最後の未記入の要素を除く）
+    ''' </summary>
+    Friend Shared ReadOnly Property OptionInfoList As List(Of OptionInfoStructure)
+        Get
+            Return OptionInfo.Take(OptionInfo.Length - 1).ToList()
         End Get
     End Property
 

@@ -4,29 +4,196 @@
 Partial Friend Class LicenseClient
 
     ''' <summary>
-    ''' クライアントDLLのバージョン（サーバーから取得）
+    ''' 認証のログイン要求（LoginAndLoadOptions が作り、ライセンス要求が使う）
+    ''' </summary>
+    Private loginRequest As ServerIfCommon.ADLoginRequest
+    ''' <summary>
+    ''' 認証したライセンスの保守終了日と情報（アプリケーション情報画面に表示する）
+    ''' </summary>
+    Private grantedMaintenanceEnd As Date
+    Private grantedInformation As New List(Of String)
+
+    ''' <summary>
+    ''' このクライアントDLLのバージョン（各要求に載せる）
     ''' </summary>
     Friend Function GetClientDllVersion() As Short
-        Return GetClientDllVersion2()
+        Return CShort(AppSettings.ClientVersion)
     End Function
 
     ''' <summary>
-    ''' ライセンス認証：ログインしてオプション情報を取得する（1:成功）
+    ''' ライセンス認証（1:成功）：サーバーに接続できればログインしてライセンスを要求する。
+    ''' 接続できなければこのPCのライセンスを使う。メッセージ表示時は成功後にアプリケーション情報を表示する。
     ''' </summary>
     Friend Function SendToServerExpandedAttestLicenseRequest() As Integer
-        Dim result As Integer = LoginAndLoadOptions()
-        If result = 1 Then
-            AppSettings.ResponseOptions = AppSettings.LoginOptions
-            AppSettings.UserName = AppSettings.LicenseInfo.UserName
+        Dim result As Integer
+        serverConnection.ServerRetryinterval = 1
+        If serverConnection.ServerConnect(False) Then
+            result = LoginAndLoadOptions()
+            If result = 1 Then
+                result = RequestLicense()
+            End If
+        Else
+            result = AttestLocalLicense()
+        End If
+        If result = 1 AndAlso Not MessageBox.Quiet Then
+            result = ShowApplicationInfo()
         End If
         Return result
     End Function
 
     ''' <summary>
-    ''' ライセンス再取得（ログイン確認）
+    ''' ライセンス要求（ログイン要求とホストが登録したオプション）。取得したライセンスをこのPCのライセンスとして保存する（1:取得 0:失敗）
+    ''' </summary>
+    Friend Function RequestLicense() As Integer
+        Dim request As New ServerIfCommon.ADLicenseRequest() With {.LoginRequest = loginRequest}
+        For Each info As AppSettings.OptionInfoStructure In AppSettings.OptionInfoList
+            request.Options.Add(New ServerIfCommon.[Option](CByte(info.ID), info.Name, True, info.Type))
+        Next
+        Dim response As ServerIfCommon.ADLicenseResponse
+        Do
+            response = ServerIfCommon.ADLicenseResponse.XmlDeserialize(Exchange(Function(text) ServerIF.ADLicenseRequest(text), request.XmlSerialize()))
+        Loop While NeedsReconnect(If(response Is Nothing, Nothing, response.LoginResponse))
+        If response Is Nothing OrElse response.LoginResponse Is Nothing Then
+            Return 0
+        End If
+        If Not (response.Status AndAlso response.LoginResponse.Status) Then
+            ShowRefusal(If(response.ServerMsg, response.LoginResponse.ServerMsg))
+            Return 0
+        End If
+        ApplyLicense(response.LicenseCode, response.Information)
+        AppSettings.UserName = response.LoginResponse.UserName
+        UpdateUserCredentials(response.LoginResponse.UserID, response.LoginResponse.UserLongID, AppSettings.Password, response.LoginResponse.UserName)
+        Return 1
+    End Function
+
+    ''' <summary>
+    ''' ライセンス再取得（1:再取得 0:失敗。失敗してもこのPCのライセンスはそのまま）
     ''' </summary>
     Friend Function RegetLicense() As Integer
-        Return ValidateLicenseLogin()
+        If AppSettings.LicenseInfo Is Nothing Then
+            AppSettings.LicenseInfo = New LicenseManager(AppConstants.SettingsFileName, AppConstants.ExecutableFileName)
+        End If
+        serverConnection.ServerRetryinterval = 1
+        If Not serverConnection.ServerConnect(False) Then
+            MessageBox.Show(Messages.ServerConnectErrorMessage(), Messages.ServerConnectErrorTitle(), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return 0
+        End If
+        If AppSettings.LicenseInfo.UserID <> "" Then
+            AppSettings.UserId = AppSettings.LicenseInfo.UserID
+            AppSettings.Password = AppSettings.LicenseInfo.Password
+        End If
+        Dim entry As LicenseManager.ApplicationLicense.LicenseEntry = AppSettings.LicenseInfo.FindLicenseEntry(AppSettings.ApplicationId, AppSettings.AppVersion)
+        Dim request As New ServerIfCommon.ADLicenseRegetRequest()
+        request.LoginRequest = New ServerIfCommon.ADLoginRequest(AppSettings.UserId, AppSettings.Password, "", AppSettings.ApplicationId, AppSettings.AppVersion, AppSettings.OriginalFileName, AppSettings.MacAddress, GetClientDllVersion())
+        NormalizeUserId(request.LoginRequest.UserID, AppSettings.UsingUserName)
+        request.LicenseCode = New ServerIfCommon.LicenseCode() With {.UsingLicenseID = If(entry Is Nothing, 0, entry.UsingLicenseId)}
+        Dim response As ServerIfCommon.ADLicenseRegetResponse
+        Do
+            response = ServerIfCommon.ADLicenseRegetResponse.XmlDeserialize(Exchange(Function(text) ServerIF.ADLicenseReget(text), request.XmlSerialize()))
+        Loop While NeedsReconnect(If(response Is Nothing, Nothing, response.LoginResponse))
+        If response Is Nothing OrElse response.LoginResponse Is Nothing Then
+            Return 0
+        End If
+        If Not (response.Status AndAlso response.LoginResponse.Status) Then
+            ShowRefusal(If(response.ServerMsg, response.LoginResponse.ServerMsg))
+            Return 0
+        End If
+        ApplyLicense(response.LicenseCode, response.Information)
+        Return 1
+    End Function
+
+    Private ReadOnly Property ServerIF As CommonLibrary.DalvaDex.ServerIF
+        Get
+            Return CType(serverConnection.WebReferences, CommonLibrary.DalvaDex.ServerIF)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' 要求を暗号化して送り、復号した応答を返す（通信できないときは空）
+    ''' </summary>
+    Private Function Exchange(ByVal send As Func(Of String, String), ByVal requestText As String) As String
+        Try
+            Return AppSettings.Cipher.Decrypt(send(AppSettings.Cipher.Encrypt(requestText)))
+        Catch ex As Exception
+            Return ""
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' 応答がない・DB接続エラーのとき再接続する（再接続できたら True：送り直す）
+    ''' </summary>
+    Private Function NeedsReconnect(ByVal response As ServerIfCommon.ADLoginResponse) As Boolean
+        If response IsNot Nothing AndAlso Not response.SQLServerConErr Then
+            Return False
+        End If
+        Return CBool(serverConnection.LoginReconect())
+    End Function
+
+    ''' <summary>
+    ''' 取得・再取得したライセンスをこのPCのライセンスとして保存し、ホストが読む値にする
+    ''' </summary>
+    Private Sub ApplyLicense(ByVal code As ServerIfCommon.LicenseCode, ByVal information As List(Of String))
+        AppSettings.LicenseInfo.SaveLicense(AppSettings.ApplicationId, AppSettings.AppVersion, AppSettings.OriginalFileName, code, AppSettings.ApplicationName)
+        AppSettings.LicenseForm = CByte(code.LicenseForm)
+        AppSettings.ExpirationDate = code.LicenseExpire
+        AppSettings.ResponseOptions = code.OptionList
+        grantedMaintenanceEnd = code.MaintenanceEndDate
+        grantedInformation = information
+    End Sub
+
+    ''' <summary>
+    ''' サーバーの拒否を表示する
+    ''' </summary>
+    Private Sub ShowRefusal(ByVal serverMessage As String)
+        Dim message As String = AppSettings.ApplicationName & Messages.LicenseNotAcquiredMessage()
+        If serverMessage <> "" Then
+            message = message & Messages.MessageSeparator() & serverMessage
+        End If
+        MessageBox.Show(message, Messages.LicenseTitle(), MessageBoxButtons.OK, MessageBoxIcon.Error)
+    End Sub
+
+    ''' <summary>
+    ''' サーバーに接続できないときの認証：このPCのライセンスを使う。ないときは、メッセージ表示時に限り
+    ''' ライセンスコード画面で受け付けたコードをこのPCのライセンスにする（1:成功 0:失敗）
+    ''' </summary>
+    Private Function AttestLocalLicense() As Integer
+        If InitializeLicenseInfo() <> 1 Then
+            If MessageBox.Quiet Then
+                Return 0
+            End If
+            Using dialog As New LicenseDialog() With {.AppName = AppSettings.ApplicationName}
+                dialog.ShowDialog()
+                If dialog.EndCode <> 1 Then
+                    Return 0
+                End If
+                AppSettings.LicenseInfo.SaveLicense(dialog.ManualLicenseCode, AppSettings.ApplicationName)
+            End Using
+            If InitializeLicenseInfo() <> 1 Then
+                Return 0
+            End If
+        End If
+        Dim entry As LicenseManager.ApplicationLicense.LicenseEntry = AppSettings.LicenseInfo.FindLicenseEntry(AppSettings.ApplicationId, AppSettings.AppVersion)
+        AppSettings.LicenseForm = CByte(entry.LicenseForm)
+        AppSettings.ExpirationDate = entry.LicenseExpirationDate
+        AppSettings.UserName = AppSettings.LicenseInfo.UserName
+        AppSettings.ResponseOptions = entry.Options.Where(Function(o) o.Status).Select(Function(o) New ServerIfCommon.[Option](o.OptionId, o.OptionName, True)).ToList()
+        grantedMaintenanceEnd = entry.MaintenanceEndDate
+        grantedInformation = New List(Of String)
+        Return 1
+    End Function
+
+    ''' <summary>
+    ''' 認証したライセンスのアプリケーション情報を表示する（1:起動 2:アプリケーション終了）
+    ''' </summary>
+    Private Function ShowApplicationInfo() As Integer
+        ownerForm = New LicenseForm()
+        ownerForm.AppNameTextBox.Text = AppSettings.ApplicationName
+        ownerForm.UserNameTextBox.Text = AppSettings.UserName
+        ownerForm.ExpirationDateTextBox.Text = AppSettings.ExpirationDate.ToShortDateString()
+        ownerForm.MaintenanceEndDateTextBox.Text = grantedMaintenanceEnd.ToShortDateString()
+        ownerForm.InfoTextBox.Text = String.Join(Messages.ItemSeparator(), If(grantedInformation, New List(Of String)))
+        ownerForm.ShowDialog()
+        Return If(ownerForm.EndCode = 1, 1, 2)
     End Function
 
     ''' <summary>

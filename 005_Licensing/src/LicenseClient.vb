@@ -847,7 +847,6 @@ Partial Friend Class LicenseClient
         Dim success As Integer = 1
         Dim regetRequest As New ServerIfCommon.ADLicenseRegetRequest()
         serverConnected = False
-        Dim loginRequest As ServerIfCommon.ADLoginRequest
         Dim checkRunning As Boolean = True
         Dim loginResponse As ServerIfCommon.ADLoginResponse
         While checkRunning
@@ -892,7 +891,7 @@ Partial Friend Class LicenseClient
             If Not serverConnected Then
                 Dim expectContinue As Boolean = serverConnection.ChangeExpect100ContinueFlg
             End If
-            Dim updateCheck As Integer = VerifyClientDllUpdate(0)
+            Dim updateCheck As Integer = CheckLiveUpdate(0)
             If updateCheck <> 1 Then
                 Return updateCheck
             End If

@@ -39,6 +39,46 @@ Partial Friend Class LicenseManager
     End Sub
 
     ''' <summary>
+    ''' 取得したライセンスをこのPCのライセンスとして保存する（使用可。使用可のオプションは取得済み）
+    ''' </summary>
+    Friend Sub SaveLicense(ByVal appId As UShort, ByVal ver As Short, ByVal revision As Short, ByVal code As ServerIfCommon.LicenseCode, ByVal appName As String)
+        Dim entry As ApplicationLicense.LicenseEntry = FindLicenseEntry(appId, ver)
+        If entry Is Nothing Then
+            entry = New ApplicationLicense.LicenseEntry(ComposeKeyPath(CStr(appId)), CStr(ver), CryptoIV, CryptoKey)
+            entry.LicenseRegistrationDate = Today
+        End If
+        entry.Version = ver
+        entry.Revision = revision
+        entry.ApplicationName = appName
+        entry.LicenseExpirationDate = code.LicenseExpire
+        entry.LicenseForm = code.LicenseForm
+        entry.TransmitFlag = code.TransmitFlag
+        entry.UsingLicenseId = code.UsingLicenseID
+        entry.AvailableFlag = True
+        entry.kd()
+        If FindApplication(appId) Is Nothing Then
+            Dim appLicense As New ApplicationLicense(ComposeKeyPath(CStr(appId)), CryptoIV, CryptoKey)
+            appLicense.LoadLicenses()
+            Applications.Add(appLicense)
+        Else
+            RefreshApplication(appId, ver)
+        End If
+        For Each opt As ServerIfCommon.[Option] In code.OptionList
+            If opt.Usable Then
+                AddOptionLicense(appId, ver, opt.OptionID, opt.OptionName)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' ライセンスコード（手入力）のライセンスをこのPCのライセンスとして保存する
+    ''' </summary>
+    Friend Sub SaveLicense(ByVal data As LicenseData, ByVal appName As String)
+        Dim code As New ServerIfCommon.LicenseCode() With {.LicenseExpire = data.Expiry.Date, .LicenseForm = data.LicenseForm, .TransmitFlag = data.TransferMode, .UsingLicenseID = data.UserCount, .OptionList = data.Options}
+        SaveLicense(data.ProductCode, data.Version, data.Revision, code, appName)
+    End Sub
+
+    ''' <summary>
     ''' オプションライセンスを取得済みとして保存する
     ''' </summary>
     Friend Sub AddOptionLicense(ByVal appId As UShort, ByVal ver As Short, ByVal optionId As Integer, ByVal optionName As String)

@@ -313,10 +313,10 @@ Public Class ClientDllIf
         End Set
     End Property
     Private Sub AddOption(ByVal optionId As Integer, ByVal optionName As String, ByVal optionType As Integer)
-        AppSettings.OptionInfoList.Add(New AppSettings.OptionInfoStructure(optionId, optionName, optionType))
+        AddOptionInfo(optionId, optionName, optionType)
     End Sub
     Private Sub ClearOptions()
-        AppSettings.OptionInfoList.Clear()
+        ReDim AppSettings.OptionInfo(0)
     End Sub
 End Class
 End Namespace
