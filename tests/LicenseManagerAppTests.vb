@@ -32,20 +32,76 @@ Public Class LicenseManagerAppTests
         Return form
     End Function
 
+    Private Shared Function LicenceStore() As Licensing.LicenseManager
+        Return New Licensing.LicenseManager(Licensing.AppConstants.SettingsFileName, Licensing.AppConstants.ExecutableFileName)
+    End Function
+
+    ''' <summary>
+    ''' This PC's store holds one licence, as a grant of application 61 version 2 would carry it.
+    ''' </summary>
+    Private Shared Sub RecordOneLicence()
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(Licensing.AppConstants.ConfigName, False)
+        Dim granted As New LicenseCode("user0001", 61, 2, 1, 1, Today.AddYears(1), 0, 77) With {.OptionList = New List(Of [Option]) From {New [Option](4, "Option4", True)}}
+        LicenceStore().SaveLicense(61, 2, 1, granted, "Granted")
+    End Sub
+
     <Fact>
-    Public Sub GetAndReturnReachTheServerAndShowItsRefusal()
+    Public Sub ReturnTabListsThisPCsLicencesAndAReturnedOneIsRefusedToHosts()
+        RecordOneLicence()
+        Using form = NewMainForm()
+            Dim grid = CommonFormTests.Find(Of DataGridView)(form, "ReturnAppListDataGridView")
+            Assert.Equal("Granted 2", CStr(grid.Rows.Cast(Of DataGridViewRow)().Single().Cells(1).Value))
+        End Using
+        Dim listed As New List(Of BDLicenseInfo)
+        Dim store = LicenceStore()
+        store.ExportLicenseInfo(listed)
+        Assert.Equal(77, listed.Single().UsingLicenseID)
+        Assert.Equal(4, listed.Single().Options.Single(Function(o) o.Usable).OptionID)
+        Assert.Equal(1, store.GetUserAppLicense(61, 2, Nothing))
+        store.MarkLicenseReturned(61, 2, False)
+        Assert.Equal(0, LicenceStore().GetUserAppLicense(61, 2, Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub OptionTicksReachTheRequest()
+        Dim code As New LicenseCode() With {.OptionList = New List(Of [Option]) From {New [Option](1, "One", True), New [Option](2, "Two", True)}}
+        Dim timer As New Timer() With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim optionForm = Application.OpenForms.OfType(Of OptionSelectForm)().FirstOrDefault(Function(f) f.Visible)
+                                   If optionForm Is Nothing Then Return
+                                   timer.Stop()
+                                   optionForm.Option_DataGridView.Rows(1).Cells(0).Value = False
+                                   CommonFormTests.Find(Of Button)(optionForm, "LoginButton").PerformClick()
+                               End Sub
+        timer.Start()
+        Using form = NewMainForm()
+            form.ChooseOptions(code)
+        End Using
+        timer.Dispose()
+        Assert.True(code.OptionList(0).Usable)
+        Assert.False(code.OptionList(1).Usable)
+    End Sub
+
+    <Fact>
+    Public Sub GetAndReturnShowTheServersRefusalAndARefusedLoginIsAskedAgain()
+        RecordOneLicence()
         Using server As New StandIn(), closer As New DialogCloser(), form = NewMainForm()
             CommonFormTests.Find(Of Button)(form, "LicenseGet_Button").PerformClick()
             Assert.Contains("refuses", CommonFormTests.Find(Of TextBox)(form, "GetInfoTextBox").Text)
             Assert.True(LookupKeys.UserLicCtl.bServerIf)
             Assert.Empty(form.LicenseInfos)
-            form.LicenseInfos = Nothing
+            Assert.Null(form.LoginRequest)
+            Dim shown As Integer = closer.Captions.Count
+            CommonFormTests.Find(Of Button)(form, "GetNewInfo_Button").PerformClick()
+            Assert.Equal(shown + 2, closer.Captions.Count)
+            form.LoginRequest = New BDLoginRequest("user0001", "secret", "", New Byte() {1}, 1)
             CommonFormTests.Find(Of TabControl)(form, "TabControl1").SelectedIndex = 1
+            CommonFormTests.Find(Of DataGridView)(form, "ReturnAppListDataGridView").Rows(0).Cells(0).Value = True
             CommonFormTests.Find(Of TextBox)(form, "ReturnInfoTextBox").Text = ""
             CommonFormTests.Find(Of Button)(form, "LicenseRturn_Button").PerformClick()
             Assert.Contains("refuses", CommonFormTests.Find(Of TextBox)(form, "ReturnInfoTextBox").Text)
-            Assert.Equal(2, closer.Captions.Count)
         End Using
+        Assert.Equal(1, LicenceStore().GetUserAppLicense(61, 2, Nothing))
     End Sub
 
     <Fact>
@@ -53,7 +109,7 @@ Public Class LicenseManagerAppTests
         Using closer As New DialogCloser(), form = NewMainForm()
             CommonFormTests.Find(Of Button)(form, "LicenseGet_Button").PerformClick()
             Assert.False(LookupKeys.UserLicCtl.bServerIf)
-            Assert.Contains("ライセンスコード入力", closer.Captions)
+            Assert.Contains("FormTitleText", closer.Captions)
         End Using
     End Sub
 

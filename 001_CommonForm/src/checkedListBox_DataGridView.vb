@@ -21,6 +21,8 @@ Public Class CheckedListBox_DataGridView
         CheckedListBoxDgv.Item(0, CheckedListBoxDgv.CurrentCell.RowIndex).Value = Not CheckedListBoxDgv.Item(0, CheckedListBoxDgv.CurrentCell.RowIndex).Value
     End Sub
     Private Sub dgv_MouseClick(sender As Object, e As MouseEventArgs)
+        ' An empty list has no current cell: a click there changes nothing.
+        If CheckedListBoxDgv.CurrentCell Is Nothing Then Return
         If CheckedListBoxDgv.Item(0, CheckedListBoxDgv.CurrentCell.RowIndex).ReadOnly = True Then Return
         Dim cnt = CheckedListBoxDgv.FirstDisplayedScrollingRowIndex
         Dim high As Integer = 0, h = 0

@@ -132,6 +132,6 @@ Partial Friend Class LicenseRequestForm
     ''' 画面タイトル
     ''' </summary>
     Private Shared Function GetUNS_Installer_Failure_Form_Text() As String
-        Return "ライセンス申請コード"
+        Return "GetUNS_Installer_Failure_Form_Text"
     End Function
 End Class

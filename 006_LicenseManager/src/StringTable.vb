@@ -1,6 +1,6 @@
 ''' <summary>
 ''' LicenseManager の文字列（画面の文字列・コントロール名・レジストリ名・書式・区切り）。
-''' 値はこのプロジェクトが決めたもの：表示文字列は短い文言、名前はメンバー名かコントロール名、書式と区切りは呼び出し元が動く最も単純な値。
+''' 値はこのプロジェクトが決めたもの：表示文字列はメンバー名、名前はメンバー名かコントロール名、書式と区切りは呼び出し元が動く最も単純な値。
 ''' </summary>
 Friend NotInheritable Class StringTable
 
@@ -14,7 +14,7 @@ Friend NotInheritable Class StringTable
         Return "DataValueName"
     End Function
     Friend Shared Function FormTitleText() As String
-        Return "ライセンスコード入力"
+        Return "FormTitleText"
     End Function
     Friend Shared Function HashDefaultName() As String
         Return "HashDefaultName"
@@ -29,7 +29,7 @@ Friend NotInheritable Class StringTable
         Return "IdValueName"
     End Function
     Friend Shared Function LicenseGetButtonText() As String
-        Return "ライセンス取得"
+        Return "LicenseGetButtonText"
     End Function
     Friend Shared Function StatusDefaultName() As String
         Return "StatusDefaultName"
@@ -38,7 +38,7 @@ Friend NotInheritable Class StringTable
         Return "StatusValueName"
     End Function
     Friend Shared Function TextAt1000Length6() As String
-        Return "閉じる"
+        Return "TextAt1000Length6"
     End Function
     Friend Shared Function TextAt10358Length16() As String
         Return "LblInfo2"
@@ -53,7 +53,7 @@ Friend NotInheritable Class StringTable
         Return New String(" "c, 20)
     End Function
     Friend Shared Function TextAt12784Length224() As String
-        Return "ライセンスコードを入力してください。"
+        Return "TextAt12784Length224"
     End Function
     Friend Shared Function TextAt12Length6() As String
         Return "TextAt12Length6"
@@ -83,13 +83,13 @@ Friend NotInheritable Class StringTable
         Return "LicenseCode_TextBox"
     End Function
     Friend Shared Function TextAt3582Length124() As String
-        Return "ライセンスコードが正しくありません。"
+        Return "TextAt3582Length124"
     End Function
     Friend Shared Function TextAt3634Length26() As String
-        Return "申請コード発行"
+        Return "TextAt3634Length26"
     End Function
     Friend Shared Function TextAt3678Length8() As String
-        Return "エラー"
+        Return "TextAt3678Length8"
     End Function
     Friend Shared Function TextAt3760Length14() As String
         Return "TextAt3760Length14"
@@ -104,13 +104,13 @@ Friend NotInheritable Class StringTable
         Return "LicenseGetButton"
     End Function
     Friend Shared Function TextAt560Length16() As String
-        Return "ライセンスコード"
+        Return "TextAt560Length16"
     End Function
     Friend Shared Function TextAt624Length8() As String
-        Return "OK"
+        Return "TextAt624Length8"
     End Function
     Friend Shared Function TextAt9832Length270() As String
-        Return "ライセンスコードがない場合は申請コードを発行して販売元へ送付してください。"
+        Return "TextAt9832Length270"
     End Function
     Friend Shared Function TextAt984Length16() As String
         Return "OkButton"

@@ -172,7 +172,7 @@ Public Class StandInServer
                 Dim request = BDLicenseReturnRequest.XmlDeserialize(payload)
                 Dim response As New BDLicenseReturnResponse() With {.LoginResponse = Refused(request.BDLoginRequest?.UserID)}
                 For Each code As LicenseCode In request.LicenseCodeList
-                    response.LicenseReturnResponseList.Add(New LicenseReturnResponse() With {.Status = False, .ServerMsg = RefusedMessage, .UserID = code.UserID, .LicenseID = code.LicenseID, .ApplicationID = code.ApplicationID, .UsingLicenseID = code.UsingLicenseID})
+                    response.LicenseReturnResponseList.Add(New LicenseReturnResponse() With {.Status = False, .ServerMsg = RefusedMessage, .UserID = code.UserID, .LicenseID = code.LicenseID, .ApplicationID = code.ApplicationID, .ApplicationVersion = code.ApplicationVersion, .ApplicationRevision = code.ApplicationRevision, .UsingLicenseID = code.UsingLicenseID})
                 Next
                 Return response.XmlSerialize()
         End Select
