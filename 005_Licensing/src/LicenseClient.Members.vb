@@ -1,5 +1,5 @@
 ''' <summary>
-''' ClientDllIf とライセンス画面が呼ぶ入口（処理は LicenseClient の既存の関数が行う）
+''' ClientDllIf とライセンス画面が呼ぶ入口（ライセンスの要求・再取得、サーバーに接続できないときの認証、アプリケーション情報）
 ''' </summary>
 Partial Friend Class LicenseClient
 
@@ -53,14 +53,9 @@ Partial Friend Class LicenseClient
         Do
             response = ServerIfCommon.ADLicenseResponse.XmlDeserialize(Exchange(Function(text) ServerIF.ADLicenseRequest(text), request.XmlSerialize()))
         Loop While NeedsReconnect(If(response Is Nothing, Nothing, response.LoginResponse))
-        If response Is Nothing OrElse response.LoginResponse Is Nothing Then
+        If response Is Nothing OrElse Not AcceptLicense(response.Status, response.LoginResponse, response.ServerMsg, response.LicenseCode, response.Information) Then
             Return 0
         End If
-        If Not (response.Status AndAlso response.LoginResponse.Status) Then
-            ShowRefusal(If(response.ServerMsg, response.LoginResponse.ServerMsg))
-            Return 0
-        End If
-        ApplyLicense(response.LicenseCode, response.Information)
         AppSettings.UserName = response.LoginResponse.UserName
         UpdateUserCredentials(response.LoginResponse.UserID, response.LoginResponse.UserLongID, AppSettings.Password, response.LoginResponse.UserName)
         Return 1
@@ -91,15 +86,7 @@ Partial Friend Class LicenseClient
         Do
             response = ServerIfCommon.ADLicenseRegetResponse.XmlDeserialize(Exchange(Function(text) ServerIF.ADLicenseReget(text), request.XmlSerialize()))
         Loop While NeedsReconnect(If(response Is Nothing, Nothing, response.LoginResponse))
-        If response Is Nothing OrElse response.LoginResponse Is Nothing Then
-            Return 0
-        End If
-        If Not (response.Status AndAlso response.LoginResponse.Status) Then
-            ShowRefusal(If(response.ServerMsg, response.LoginResponse.ServerMsg))
-            Return 0
-        End If
-        ApplyLicense(response.LicenseCode, response.Information)
-        Return 1
+        Return If(response IsNot Nothing AndAlso AcceptLicense(response.Status, response.LoginResponse, response.ServerMsg, response.LicenseCode, response.Information), 1, 0)
     End Function
 
     Private ReadOnly Property ServerIF As CommonLibrary.DalvaDex.ServerIF
@@ -130,16 +117,25 @@ Partial Friend Class LicenseClient
     End Function
 
     ''' <summary>
-    ''' 取得・再取得したライセンスをこのPCのライセンスとして保存し、ホストが読む値にする
+    ''' 取得・再取得の応答：取得ならライセンスをこのPCのライセンスとして保存し、ホストが読む値にする（True）。
+    ''' 拒否ならサーバーのメッセージを示す（False）
     ''' </summary>
-    Private Sub ApplyLicense(ByVal code As ServerIfCommon.LicenseCode, ByVal information As List(Of String))
+    Private Function AcceptLicense(ByVal granted As Boolean, ByVal login As ServerIfCommon.ADLoginResponse, ByVal serverMessage As String, ByVal code As ServerIfCommon.LicenseCode, ByVal information As List(Of String)) As Boolean
+        If login Is Nothing Then
+            Return False
+        End If
+        If Not (granted AndAlso login.Status) Then
+            ShowRefusal(If(String.IsNullOrEmpty(serverMessage), login.ServerMsg, serverMessage))
+            Return False
+        End If
         AppSettings.LicenseInfo.SaveLicense(AppSettings.ApplicationId, AppSettings.AppVersion, AppSettings.OriginalFileName, code, AppSettings.ApplicationName)
         AppSettings.LicenseForm = CByte(code.LicenseForm)
         AppSettings.ExpirationDate = code.LicenseExpire
         AppSettings.ResponseOptions = code.OptionList
         grantedMaintenanceEnd = code.MaintenanceEndDate
         grantedInformation = information
-    End Sub
+        Return True
+    End Function
 
     ''' <summary>
     ''' サーバーの拒否を表示する
