@@ -63,7 +63,7 @@ Public Class LicenseManagerAppTests
     End Sub
 
     <Fact>
-    Public Sub OptionTicksReachTheRequest()
+    Public Sub OptionTicksReachTheRequestAndTheMainWindowAnswersAgain()
         Dim code As New LicenseCode() With {.OptionList = New List(Of [Option]) From {New [Option](1, "One", True), New [Option](2, "Two", True)}}
         Dim timer As New Timer() With {.Interval = 100}
         AddHandler timer.Tick, Sub()
@@ -76,6 +76,7 @@ Public Class LicenseManagerAppTests
         timer.Start()
         Using form = NewMainForm()
             form.ChooseOptions(code)
+            Assert.True(form.Enabled)
         End Using
         timer.Dispose()
         Assert.True(code.OptionList(0).Usable)

@@ -5,9 +5,9 @@
 Public Class LicenseReturnInfoForm
 
     Private Sub Close_Button_Click(sender As Object, e As EventArgs) Handles Close_Button.Click
-        ' Hides rather than closes, so the caller can still read the check box and text
-        ' afterwards.
-        Me.Hide()
+        ' A form shown with ShowDialog is not disposed by Close, so the caller can still read the
+        ' check box and text afterwards.
+        Me.Close()
     End Sub
 
     '-----------------------------------------------------------------------------------------

@@ -21,8 +21,8 @@ Partial Class LicenseDialog
 
 	Private Sub CloseButton_Click(sender As System.Object, e As System.EventArgs) Handles CloseButton.Click
 		EndCode = 2
-		' Hides instead of closing, so the caller can still read EndCode.
-		Hide()
+		' Shown with ShowDialog, the dialog is not disposed by Close, so the caller can still read EndCode.
+		Close()
 	End Sub
 
 	Private Function ValidateLicenseCode(code As String) As Boolean
@@ -45,7 +45,7 @@ Partial Class LicenseDialog
 		ElseIf ValidateLicenseCode(license.TextEncodingName) Then
 			ManualLicenseCode = license
 			EndCode = 1
-			Hide()
+			Close()
 		End If
 	End Sub
 

@@ -41,7 +41,7 @@ Friend Class LicenseForm
     Private Sub CloseButton_Click(sender As Object, e As EventArgs) Handles CloseButton.Click
         ' EndCode is what the caller reads.
         Me.EndCode = 2
-        Me.Hide()
+        Me.Close()
     End Sub
 
     ''' <summary>起動ボタンクリック時の処理</summary>
@@ -49,7 +49,7 @@ Friend Class LicenseForm
     ''' <param name="e">イベントデータ</param>
     Private Sub AppStartButton_Click(sender As Object, e As EventArgs) Handles AppStartButton.Click
         Me.EndCode = 1
-        Me.Hide()
+        Me.Close()
     End Sub
 
     ''' <summary>ライセンス再取得ボタンクリック時の処理</summary>
@@ -76,7 +76,7 @@ Friend Class LicenseForm
         ' If there is still no licence after the re-get, the dialog ends as if closed.
         If AppSettings.iCheck.IsLicenseNone Then
             Me.EndCode = 2
-            Me.Hide()
+            Me.Close()
         End If
 
     End Sub

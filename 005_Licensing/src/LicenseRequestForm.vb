@@ -95,9 +95,9 @@ Partial Friend Class LicenseRequestForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     Private Sub CloseButton_Click(sender As System.Object, e As System.EventArgs) Handles CloseButton.Click
-        ' This hides the form rather than closing it, like the X button, so the form can be shown
-        ' again.
-        Me.Hide()
+        ' Closes the form like the X button; shown with ShowDialog, it is not disposed and can be
+        ' shown again.
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -119,11 +119,11 @@ Partial Friend Class LicenseRequestForm
         Const WM_SYSCOMMAND As Integer = &H112
         Const SC_CLOSE As Integer = &HF060
 
-        ' The X button only hides the form, without passing the message on, so the form is not
-        ' disposed and the caller can show it again. All other messages go to the base handler.
+        ' The X button closes the form like the close button. All other messages go to the base
+        ' handler.
         If m.Msg = WM_SYSCOMMAND AndAlso m.WParam.ToInt32() = SC_CLOSE Then
             '[✖]（Xボタン）がクリックされた時の処理
-            Me.Hide()
+            Me.Close()
         Else
             MyBase.WndProc(m)
         End If

@@ -68,7 +68,7 @@ Partial Friend Class LicenseForm
 
     Private Sub CloseButton_Click(sender As Object, e As EventArgs)
         LastResult = 2
-        Hide()
+        Close()
     End Sub
 
     ''' <summary>
@@ -83,7 +83,7 @@ Partial Friend Class LicenseForm
         ElseIf IsAllowedRegion(license.TextEncodingName) Then
             LicenseKey = code
             LastResult = 1
-            Hide()
+            Close()
         End If
     End Sub
 

@@ -12,16 +12,16 @@ Friend Class LicenseInfoForm
     ' Close Button
     Private Sub CloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
 
-        ' Set before Hide so the value is in place when the caller regains control.
+        ' Set before Close so the value is in place when the caller regains control.
         ExitAction = 2
-        Me.Hide()
+        Me.Close()
     End Sub
 
     'Software Start
     Private Sub AppStartButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AppStartButton.Click
 
         ExitAction = 1
-        Me.Hide()
+        Me.Close()
     End Sub
 
     ' New License Get

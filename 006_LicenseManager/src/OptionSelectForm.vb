@@ -97,8 +97,8 @@ Friend Class OptionSelectForm
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub CloseButton_Click(sender As Object, e As EventArgs) Handles CloseButton.Click
-        ' Hiding rather than closing keeps the form and its fields available to the caller.
-        Me.Hide()
+        ' Shown with ShowDialog, the form is not disposed by Close: its fields stay available to the caller.
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -108,7 +108,7 @@ Friend Class OptionSelectForm
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub LoginButton_Click(sender As Object, e As EventArgs) Handles LoginButton.Click
-        Me.Hide()
+        Me.Close()
 
     End Sub
 
@@ -119,7 +119,7 @@ Friend Class OptionSelectForm
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub AllCloseButton_Click(sender As Object, e As EventArgs) Handles AllCloseButton.Click
-        Me.Hide()
+        Me.Close()
 
     End Sub
 
