@@ -17,6 +17,9 @@ Public Class CheckedListBox_DataGridView
         End Select
     End Sub
     Private Sub dgv_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+        ' A click on the check box column is toggled by dgv_MouseClick alone. Under Mono a click in
+        ' the current row raises no SelectionChanged, so the text cell is made current here too.
+        If e.ColumnIndex = 0 Then dgv_SelectionChanged(sender, e) : Return
         If CheckedListBoxDgv.Item(0, CheckedListBoxDgv.CurrentCell.RowIndex).ReadOnly = True Then Return
         CheckedListBoxDgv.Item(0, CheckedListBoxDgv.CurrentCell.RowIndex).Value = Not CheckedListBoxDgv.Item(0, CheckedListBoxDgv.CurrentCell.RowIndex).Value
     End Sub
@@ -24,14 +27,16 @@ Public Class CheckedListBox_DataGridView
         ' An empty list has no current cell: a click there changes nothing.
         If CheckedListBoxDgv.CurrentCell Is Nothing Then Return
         If CheckedListBoxDgv.Item(0, CheckedListBoxDgv.CurrentCell.RowIndex).ReadOnly = True Then Return
+        ' Only the check box column: a click on the text is toggled by dgv_CellClick.
+        If e.X > CheckedListBoxDgv.Columns(0).Width Then Return
         Dim cnt = CheckedListBoxDgv.FirstDisplayedScrollingRowIndex
         Dim high As Integer = 0, h = 0
         For l = cnt To CheckedListBoxDgv.Rows.Count - 1
             If h <> 0 Then high = h + 1
 
-            h = CheckedListBoxDgv.Rows(l).Height
+            h += CheckedListBoxDgv.Rows(l).Height
             If CheckedListBoxDgv.Height < high Then Exit For
-            If high <= e.X And e.X <= h Then
+            If high <= e.Y And e.Y <= h Then
                 CheckedListBoxDgv.Item(0, CheckedListBoxDgv.CurrentCell.RowIndex).Value = Not CheckedListBoxDgv.Item(0, CheckedListBoxDgv.CurrentCell.RowIndex).Value
             End If
         Next
@@ -91,7 +96,7 @@ Public Class CheckedListBox_DataGridView
             If pType = 1 Then
                 .Cells(0).Value = False
                 .Cells(0).ReadOnly = True
-                .DefaultCellStyle.BackColor = Color.LightBlue
+                .DefaultCellStyle = New DataGridViewCellStyle(.DefaultCellStyle) With {.BackColor = Color.LightBlue}
                 .ReadOnly = True
             End If
         End With
