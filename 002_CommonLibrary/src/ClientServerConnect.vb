@@ -323,6 +323,7 @@ LOGIN_NG:
     Private Sub WaitFrmClose()
 
         HideWaitDialog()
+        If WaitDialog IsNot Nothing Then WaitDialog.Dispose()
         WaitDialog = Nothing
         ' WaitDialog is Nothing here, so TextObj is cleared as well.
         TextObj = WaitDialog
@@ -355,6 +356,7 @@ LOGIN_NG:
         ' attempts made. Throws if ConStr is empty.
         Dim c1 As ConectStr = ConStr(ConStr.Count - 1)
         c1.fDbErr = True
+        ConStr(ConStr.Count - 1) = c1
         ' With defaults the limit is 2 * 2 = 4 recorded attempts.
         If ConStr.Count = (ServerRetry * 2) Then
             ConnectErrMsg()
@@ -457,6 +459,7 @@ LOGIN_NG:
 
         ' Reads the key's unnamed default value, which is Nothing if not set.
         rstr = CType(rk.GetValue(""), String)
+        rk.Close()
 
         Return (rstr)
     End Function

@@ -114,6 +114,7 @@ Friend Class LicenseRegistry
         For Each subkey As String In regkey.GetSubKeyNames()
             Debug.Print(subkey)
         Next
+        regkey.Close()
 
     End Sub
 
@@ -138,6 +139,7 @@ Friend Class LicenseRegistry
             End If
         End If
         SetFileStr = CType(regkey.GetValue(""), String)
+        regkey.Close()
 
         Return SetFileStr
     End Function
