@@ -15,7 +15,7 @@ Partial Public Class EnvironmentTestForm
     Private _logOutput As String = CStr(False)
     Private IsUploadResult As Boolean = False
 
-    Private Sub Form_Load(ByVal a As Object, ByVal b As System.EventArgs) Handles MyBase.Load
+    Private Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = SetFormIcon()
 
         Me.Text = Me.Text & String.Format(" Ver{0}.{1}.{2}.{3}",
@@ -28,7 +28,7 @@ Partial Public Class EnvironmentTestForm
         LblInfo.Text = LblInfo.Text.Replace(REPLACE_SYSTEM, APP_TITLE)
     End Sub
 
-    Private Sub BtnAct_Click(a As Object, b As EventArgs) Handles BtnAct.Click
+    Private Sub BtnAct_Click(sender As Object, e As EventArgs) Handles BtnAct.Click
         BtnAct.Enabled = False
         TxtCheckResult.Text = ""
         ConnectTest()
@@ -39,7 +39,7 @@ Partial Public Class EnvironmentTestForm
     ''' <summary>
     ''' End stops the process at once, without raising the form closing events.
     ''' </summary>
-    Private Sub BtnEnd_Click(a As Object, b As EventArgs) Handles BtnEnd.Click
+    Private Sub BtnEnd_Click(sender As Object, e As EventArgs) Handles BtnEnd.Click
         End
     End Sub
 
@@ -82,8 +82,8 @@ Partial Public Class EnvironmentTestForm
 #End Region
 
 #Region "プロキシ設定・取得"
-    Private Function SetProxy(Optional a As Boolean = False) As System.Net.WebProxy
-        If a Then
+    Private Function SetProxy(Optional switchProxy As Boolean = False) As System.Net.WebProxy
+        If switchProxy Then
             ' This runs before the registry read, so it uses the UseNum from the previous read.
             Call _proxyRegistry.ChangeUseNum(_proxyInfo.UseNum)
         End If
