@@ -3,112 +3,112 @@
 ''' values pass through unchanged.
 ''' </summary>
 Friend Class AppOptions
-    Private _isChangePricePriority As Boolean
-    Private _minStockUnit As String
-    Private _minStockNum As Integer
-    Private _minStockTypeNum As Integer
-    Private _sortTypeMax As Integer
-    Private _sortBrand As String
-    Private _sortMaterial As String
-    Private _sortDopaj As Integer
-    Private _sortBikou As Integer
-    Private _countDisplayDopaj As Boolean
+    Private _enabled As Boolean
+    Private _displayName As String
+    Private _retryCount As Integer
+    Private _maxItems As Integer
+    Private _pageSize As Integer
+    Private _logPath As String
+    Private _serverUrl As String
+    Private _port As Integer
+    Private _threadCount As Integer
+    Private _flag As Boolean
 
     ''' <summary>
     ''' Arguments are stored in declaration order; callers pass ten positional values, so
     ''' swapping two Integer arguments compiles but fills the wrong setting.
     ''' </summary>
     Friend Sub New(enabledValue As Boolean, displayNameValue As String, retryCountValue As Integer, maxItemsValue As Integer, pageSizeValue As Integer, logPathValue As String, serverUrlValue As String, portValue As Integer, threadCountValue As Integer, flagValue As Boolean)
-        _isChangePricePriority = enabledValue
-        _minStockUnit = displayNameValue
-        _minStockNum = retryCountValue
-        _minStockTypeNum = maxItemsValue
-        _sortTypeMax = pageSizeValue
-        _sortBrand = logPathValue
-        _sortMaterial = serverUrlValue
-        _sortDopaj = portValue
-        _sortBikou = threadCountValue
-        _countDisplayDopaj = flagValue
+        _enabled = enabledValue
+        _displayName = displayNameValue
+        _retryCount = retryCountValue
+        _maxItems = maxItemsValue
+        _pageSize = pageSizeValue
+        _logPath = logPathValue
+        _serverUrl = serverUrlValue
+        _port = portValue
+        _threadCount = threadCountValue
+        _flag = flagValue
     End Sub
 
     Friend Property Enabled() As Boolean
         Get
-            Return _isChangePricePriority
+            Return _enabled
         End Get
         Set(value As Boolean)
-            _isChangePricePriority = value
+            _enabled = value
         End Set
     End Property
 
     Friend Property DisplayName() As String
         Get
-            Return _minStockUnit
+            Return _displayName
         End Get
         Set(value As String)
-            _minStockUnit = value
+            _displayName = value
         End Set
     End Property
 
     Friend Property RetryCount() As Integer
         Get
-            Return _minStockNum
+            Return _retryCount
         End Get
         Set(value As Integer)
-            _minStockNum = value
+            _retryCount = value
         End Set
     End Property
 
     Friend Property MaxItems() As Integer
         Get
-            Return _minStockTypeNum
+            Return _maxItems
         End Get
         Set(value As Integer)
-            _minStockTypeNum = value
+            _maxItems = value
         End Set
     End Property
 
     Friend Property PageSize() As Integer
         Get
-            Return _sortTypeMax
+            Return _pageSize
         End Get
         Set(value As Integer)
-            _sortTypeMax = value
+            _pageSize = value
         End Set
     End Property
 
     Friend Property LogPath() As String
         Get
-            Return _sortBrand
+            Return _logPath
         End Get
         Set(value As String)
-            _sortBrand = value
+            _logPath = value
         End Set
     End Property
 
     Friend Property ServerUrl() As String
         Get
-            Return _sortMaterial
+            Return _serverUrl
         End Get
         Set(value As String)
-            _sortMaterial = value
+            _serverUrl = value
         End Set
     End Property
 
     Friend Property Port() As Integer
         Get
-            Return _sortDopaj
+            Return _port
         End Get
         Set(value As Integer)
-            _sortDopaj = value
+            _port = value
         End Set
     End Property
 
     Friend Property ThreadCount() As Integer
         Get
-            Return _sortBikou
+            Return _threadCount
         End Get
         Set(value As Integer)
-            _sortBikou = value
+            _threadCount = value
         End Set
     End Property
 
@@ -119,12 +119,12 @@ Friend Class AppOptions
     Friend Property FlagText() As String
         Get
             ' Yields "True" or "False", which the setter reads back to the same value.
-            Return IniValueConverter.Convert(_countDisplayDopaj)
+            Return IniValueConverter.Convert(_flag)
         End Get
         Set(value As String)
             ' If the text cannot be converted, the exception leaves the previous flag value in
             ' place.
-            _countDisplayDopaj = IniValueConverter.Convert(value)
+            _flag = IniValueConverter.Convert(value)
         End Set
     End Property
 
