@@ -27,7 +27,7 @@ Friend Class LicenseInfoForm
     ' New License Get
     Private Sub LicenseReGetButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LicenseReGetButton.Click
 
-        Dim oldCursor As Object = Cursor.Current
+        Dim oldCursor As Cursor = Cursor.Current
         Cursor.Current = Cursors.WaitCursor
         Me.LicenseReGetButton.Enabled = False
 
@@ -38,12 +38,12 @@ Friend Class LicenseInfoForm
             Me.LicenseReGetButton.Enabled = True
         End If
         ' Restores the cursor saved before the wait cursor was shown.
-        Cursor.Current = CType(oldCursor, Cursor)
+        Cursor.Current = oldCursor
     End Sub
 
     Private Sub A001U01Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Me.Icon = CType(CommonForm.CommonClass.SetFormIcon(), System.Drawing.Icon)
+        Me.Icon = CommonForm.CommonClass.SetFormIcon()
         Me.AppStartButton.Select()
     End Sub
 

@@ -17,7 +17,7 @@ Friend Class OptionSelectForm
     Public OptionStates() As OptionState
 
     Dim checkDataGridView As CheckedListBox_DataGridView = New CheckedListBox_DataGridView
-    Dim m_iMasterNum As Integer = 0
+    Dim m_CurrentIndex As Integer = 0
 
     ''' <summary>
     ''' 説明文言
@@ -34,10 +34,10 @@ Friend Class OptionSelectForm
 
     Friend Property CurrentIndex() As Integer
         Get
-            Return m_iMasterNum
+            Return m_CurrentIndex
         End Get
         Set(ByVal value As Integer)
-            m_iMasterNum = value
+            m_CurrentIndex = value
         End Set
     End Property
 
