@@ -72,7 +72,7 @@ Friend Class AppConstants
 
     ' フォルダ選択範囲
     Friend Shared ReadOnly DefaultTimeout As Integer = 10
-    Friend Shared ReadOnly NoLimit As Integer = 2147483647
+    Friend Shared ReadOnly NoLimit As Integer = Integer.MaxValue
 
 End Class
 

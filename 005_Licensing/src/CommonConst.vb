@@ -5,15 +5,9 @@ End Class
 ''' <summary>定数たち</summary>
 Friend Class LogConstants
 
-    ''' <summary>
-    ''' Equals Int16.MaxValue.
-    ''' </summary>
-    Friend Const MaxShortValue As Int16 = 32767
+    Friend Const MaxShortValue As Int16 = Int16.MaxValue
 
-    ''' <summary>
-    ''' Equals Int32.MaxValue.
-    ''' </summary>
-    Friend Const MaxIntValue As Int32 = 2147483647
+    Friend Const MaxIntValue As Int32 = Int32.MaxValue
 
     ''' <summary>
     ''' VB date literals are always month/day/year, whatever the system culture. This one is

@@ -23,11 +23,8 @@ Class LimitConstants
         Level100 = 100
 
     End Enum
-    ''' <summary>
-    ''' Same values as Short.MaxValue and Integer.MaxValue.
-    ''' </summary>
-    Friend Const ShortMaxValue As Short = 32767
-    Friend Const IntMaxValue As Integer = 2147483647
+    Friend Const ShortMaxValue As Short = Short.MaxValue
+    Friend Const IntMaxValue As Integer = Integer.MaxValue
     ''' <summary>
     ''' Latest date value allowed = 2130/12/31
     ''' </summary>
