@@ -62,10 +62,8 @@ Public Class CheckedListBox_DataGridView
             .ShowCellToolTips = False
             ' Column order is fixed: 0 is the check box and 1 is the text. Every handler and
             ' AddRow address cells by these indexes.
-            Dim col As DataGridViewColumn = New DataGridViewCheckBoxColumn()
-            .Columns.Add(col)
-            Dim col2 As DataGridViewColumn = New DataGridViewTextBoxColumn()
-            .Columns.Add(col2)
+            .Columns.Add(New DataGridViewCheckBoxColumn())
+            .Columns.Add(New DataGridViewTextBoxColumn())
             .Columns(0).Width = 25
             .Columns(1).ReadOnly = True
             .Columns(1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill

@@ -6,7 +6,6 @@ Public Class RandomStringClass
     ''' <returns>生成したパスワード</returns>
     Public Shared Function CreateRandomString(intKeyLen As Integer) As String
 
-        Dim strResult As String = ""
         Dim strKey As String = ""
         ' Returns an empty string when intKeyLen is zero or less.
         While Len(strKey) < intKeyLen
@@ -18,8 +17,7 @@ Public Class RandomStringClass
                 strKey = strKey & strChr
             End If
         End While
-        strResult = strKey
-        Return strResult
+        Return strKey
 
     End Function
 
