@@ -197,8 +197,7 @@ Partial Public Class ClientServerConnect
         ' is then resolved against the current directory.
         Dim UserAgentFileName As String = IISPathGet() & CommonConst.FILENAME_USERAGENT
         If File.Exists(UserAgentFileName) Then
-            Dim shk As String = GetUserAgentFromFile(UserAgentFileName)
-            Me.WebReferences.UserAgent = shk
+            Me.WebReferences.UserAgent = GetUserAgentFromFile(UserAgentFileName)
         End If
 
         ' Phase 1 tries the starting server and phase 2 the other one. Num 2 lets LoginReconect
