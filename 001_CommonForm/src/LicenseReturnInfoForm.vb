@@ -30,20 +30,20 @@ Public Class LicenseReturnInfoForm
 
         Me.Icon = CommonClass.SetFormIcon               '画面左上に表示する小さなアイコン設定
 
-        Dim LRT_Button As Boolean = True
+        Dim hasReturnText As Boolean = True
         ' Load runs only on first display, so the caller must set the text before showing the
         ' form.
         If LicenseReturnInfo_TextBox.Text = "" Then       'TextBox=LicenseReturnInfoに情報が入っていない場合
-            LRT_Button = False
+            hasReturnText = False
         End If
-        Copy_Button.Enabled = LRT_Button            '返信用テキストが無い場合はコピーボタンを使えないようにする
+        Copy_Button.Enabled = hasReturnText            '返信用テキストが無い場合はコピーボタンを使えないようにする
 
         ' If the caller disabled the check box, Close stays enabled and the box and warning keep
         ' their visibility.
         If ChkSCSend.Enabled = True Then            '「開発者へ送信する」ON 時=メール送信OK。OFF時はメール開発者に送信してもらう内容を案内
-            Close_Button.Enabled = Not (LRT_Button)
-            ChkSCSend.Visible = (LRT_Button)
-            LblInfo2.Visible = (LRT_Button)
+            Close_Button.Enabled = Not (hasReturnText)
+            ChkSCSend.Visible = (hasReturnText)
+            LblInfo2.Visible = (hasReturnText)
         End If
 
         LblInfo2.Text = LblInfo2.Text.Replace("DEVELOPER_TAG", "DEVELOPER_NAME")
